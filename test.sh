@@ -2,10 +2,7 @@
 # Builds every part and the Windows stand-in, then runs all tests under Xvfb.
 set -uo pipefail
 cd "$(dirname "$0")"
-mkdir -p build/stubs
-for dll in user32 kernel32 advapi32 winmm; do
-  gcc -shared -fPIC -O2 -o build/stubs/lib$dll.so stubs/windows.c || exit 1
-done
+bash stubs/build.sh || exit 1
 dotnet build Tests/RalletorTests.vbproj -nologo -v q || exit 1
 export LD_LIBRARY_PATH=$PWD/build/stubs${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}
 runner=${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
