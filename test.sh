@@ -1,9 +1,11 @@
 #!/usr/bin/env bash
-# Builds every part and the Windows stand-in, then runs all tests under Xvfb.
+# Builds every part, the examples and the Windows stand-in, then runs all tests under Xvfb.
 set -uo pipefail
 cd "$(dirname "$0")"
 bash stubs/build.sh || exit 1
-dotnet build Tests/RalletorTests.vbproj -nologo -v q || exit 1
+for project in Tests/RalletorTests.vbproj examples/*/*.vbproj; do
+  dotnet build "$project" -nologo -v q || exit 1
+done
 export LD_LIBRARY_PATH=$PWD/build/stubs${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}
 runner=${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 xvfb-run -a -s "-screen 0 1024x768x24" mono "$runner" Tests/bin/Debug/net48/RalletorTests.dll -noshadow -parallel none | tee build/test.log

@@ -44,4 +44,31 @@ Friend Module Helpers
         Return CType(parent.Controls.Find(name, True).Single(), T)
     End Function
 
+    ''' <summary>
+    ''' Runs action once on the first open form of type T, from a timer, so that a modal
+    ''' ShowDialog can be driven.
+    ''' </summary>
+    Friend Sub OnceShown(Of T As Form)(ByVal action As Action(Of T))
+        Dim timer As New Timer() With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                Dim form As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                If form Is Nothing Then Return
+                timer.Dispose()
+                action(form)
+            End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Pumps messages until done returns True, for at most ten seconds.
+    ''' </summary>
+    Friend Sub WaitFor(ByVal done As Func(Of Boolean))
+        Dim limit As Date = Date.Now.AddSeconds(10)
+        Do Until done() OrElse Date.Now > limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
 End Module

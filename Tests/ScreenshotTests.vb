@@ -33,18 +33,15 @@ Public Class ScreenshotTests
     Public Sub PreviewShowsTheCaptureAtTheChosenSize(ByVal rotate As Boolean, ByVal width As Integer, ByVal height As Integer)
         Dim control As New ParameterControl()
         Dim shown As Image = Nothing
-        Using form As Form = Show(control), timer As New Timer() With {.Interval = 200}
+        Using form As Form = Show(control)
             Find(Of ComboBox)(control, "cmbSize").Text = "640×480"
             Find(Of ComboBox)(control, "cmbExtension").Text = "png"
             Find(Of CheckBox)(control, "chkRotateFlip").Checked = rotate
-            AddHandler timer.Tick,
-                Sub()
-                    For Each preview As PreviewForm In Application.OpenForms.OfType(Of PreviewForm)().ToList()
-                        shown = Find(Of PictureBox)(preview, "picPreview").BackgroundImage
-                        preview.Close()
-                    Next
-                End Sub
-            timer.Start()
+            OnceShown(Of PreviewForm)(
+                Sub(preview)
+                    shown = Find(Of PictureBox)(preview, "picPreview").BackgroundImage
+                    preview.Close()
+                End Sub)
             Find(Of Button)(control, "btnPreview").PerformClick()
         End Using
 

@@ -17,6 +17,15 @@ Public Class HotKey
     Public ReadOnly Property lParam As IntPtr
     Public ReadOnly Property IsRegist As Boolean
 
+    Public Sub New(ByVal handle As IntPtr, ByVal key As Keys, ByVal modifiers As HotkeyModifiers, ByVal id As Integer)
+        Me._Handle = handle
+        Me._Key = key
+        Me._Modifiers = modifiers
+        Me._ID = id
+        ' WM_HOTKEY carries the modifiers in the low word and the key in the high word.
+        Me._lParam = New IntPtr((CInt(key) << 16) Or CInt(modifiers))
+    End Sub
+
     Public Function Register() As Boolean
 
         ' Once registered, further calls do nothing. IsRegist follows the native result.
