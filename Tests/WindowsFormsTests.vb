@@ -54,28 +54,29 @@ Public Class WindowsFormsTests
         End Sub
     End Class
 
+    Private Shared Sub MovePointer(ByVal position As Point)
+        Cursor.Position = position
+        WaitFor(Function() Control.MousePosition = position)
+    End Sub
+
     <Fact>
     Public Sub FormMoverFollowsThePointerUntilTheLeftButtonIsReleased()
         Using form As New MouseForm() With {.StartPosition = FormStartPosition.Manual, .Location = New Point(200, 200)}
             form.Show()
-            Cursor.Position = New Point(100, 100)
-            WaitFor(Function() Control.MousePosition = New Point(100, 100))
+            MovePointer(New Point(100, 100))
             Dim mover As New FormMover(form)
 
-            Cursor.Position = New Point(130, 110)
-            WaitFor(Function() Control.MousePosition = New Point(130, 110))
+            MovePointer(New Point(130, 110))
             form.Raise(MouseButtons.None, False)
             Assert.Equal(New Point(230, 210), form.Location)
 
             form.Raise(MouseButtons.Right, True)
-            Cursor.Position = New Point(140, 110)
-            WaitFor(Function() Control.MousePosition = New Point(140, 110))
+            MovePointer(New Point(140, 110))
             form.Raise(MouseButtons.None, False)
             Assert.Equal(New Point(240, 210), form.Location)
 
             form.Raise(MouseButtons.Left, True)
-            Cursor.Position = New Point(200, 200)
-            WaitFor(Function() Control.MousePosition = New Point(200, 200))
+            MovePointer(New Point(200, 200))
             form.Raise(MouseButtons.None, False)
             Assert.Equal(New Point(240, 210), form.Location)
         End Using
