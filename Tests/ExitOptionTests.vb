@@ -22,8 +22,10 @@ Public Class ExitOptionTests
     Public Sub NoChoiceIsRefused()
         TakeReports()
         Dim param As New CommandParameter(New Dictionary(Of String, String))
+        Dim blank As New CommandParameter(New Dictionary(Of String, String) From {{"ExitType", String.Empty}})
 
         Assert.Equal("終了方法が選択されていません。", LoadExitOption().TryExecute(param))
+        Assert.Equal("終了方法が選択されていません。", LoadExitOption().TryExecute(blank))
         Assert.Equal(String.Empty, TakeReports())
     End Sub
 

@@ -56,6 +56,8 @@ Public Class ExitOption
             Return ExitType.LogOff
          Case "ロック"
             Return ExitType.Lock
+         Case Else
+            Throw New ArgumentException("終了方法が選択されていません。")
       End Select
    End Function
 

@@ -119,6 +119,7 @@ Public Class ParameterControl
             e.Graphics.DrawString(cmb.Items(e.Index).ToString(), _
                                   e.Font, _
                                   foreBrush, New Rectangle(e.Bounds.X + 34, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height), sf)
+            sf.Dispose()
 
          Finally
             If foreBrush IsNot Nothing Then

@@ -45,6 +45,7 @@ Public Class FormMover
         If capture = True Then
             RemoveHandler target.MouseMove, AddressOf target_MouseMove
             RemoveHandler target.MouseUp, AddressOf target_MouseUp
+            target = Nothing
         End If
 
         capture = False

@@ -125,6 +125,7 @@ Public NotInheritable Class VersionChecker
         Catch ex As Exception
             _IsLastVersion = True
             _IsCheckError = True
+            openVersion = New OpenVersionInfo
         Finally
             e.Result.Close()
             client.Dispose()

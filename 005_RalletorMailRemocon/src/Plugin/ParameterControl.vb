@@ -90,16 +90,20 @@ Public Class ParameterControl
                 Dim imageFormat As ImageFormat = Screenshot.ConvertKeyToImageFormat(cmbExtension.Text)
                 bmp.Save(bmpStream, imageFormat)
             End Using
+            bmpStream.Position = 0
 
             ' Saving and reloading makes the preview show the chosen format's encoding, such as
-            ' jpg compression, rather than the raw capture.
-            screenshotImage = CType(Image.FromStream(bmpStream), Bitmap)
+            ' jpg compression, rather than the raw capture. The copy no longer needs the stream.
+            Using loaded As Image = Image.FromStream(bmpStream)
+                screenshotImage = New Bitmap(loaded)
+            End Using
         End Using
 
         Using dlg As New PreviewForm()
             dlg.picPreview.BackgroundImage = screenshotImage
             dlg.ShowDialog(Me.ParentForm)
         End Using
+        screenshotImage.Dispose()
     End Sub
 End Class
 
