@@ -74,8 +74,7 @@ Public Class ExitOption
             ElseIf e = ExitType.Reboot Then
                w = NativeMethodManaged.ExitWindowsType.Reboot
             End If
-            Dim o As NativeMethodManaged.ExitWindowsOption = NativeMethodManaged.ExitWindowsOption.ForceOthersFiles
-            NativeMethodManaged.ExitWindows(w, o)
+            NativeMethodManaged.ExitWindows(w, NativeMethodManaged.ExitWindowsOption.ForceOthersFiles)
 
          Case ExitType.Hibernate, ExitType.Suspend
             Dim h As NativeMethodManaged.SystemPowerState
@@ -84,8 +83,7 @@ Public Class ExitOption
             ElseIf e = ExitType.Suspend Then
                h = NativeMethodManaged.SystemPowerState.Suspend
             End If
-            Dim f As Boolean = False
-            NativeMethodManaged.SetSystemPowerState(h, f)
+            NativeMethodManaged.SetSystemPowerState(h, False)
 
          Case ExitType.Lock
             NativeMethod.LockWorkStation()

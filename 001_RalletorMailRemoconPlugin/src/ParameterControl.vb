@@ -12,7 +12,7 @@ Public Class ParameterControl
    ''' <summary>
    ''' Blocks leaving the control while nothing is selected; a Nothing argument is ignored.
    ''' </summary>
-   Private Sub ValidationgPath(ByVal e As System.ComponentModel.CancelEventArgs)
+   Private Sub ValidateExitOption(ByVal e As System.ComponentModel.CancelEventArgs)
       If Me.cmbExitOption.SelectedIndex = -1 AndAlso e IsNot Nothing Then
          e.Cancel = True
       End If
@@ -67,7 +67,7 @@ Public Class ParameterControl
    End Sub
 
    Private Sub ParameterUserControl_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Validating
-      Me.ValidationgPath(e)
+      Me.ValidateExitOption(e)
    End Sub
 
    Private Sub cmbExitOption_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbExitOption.DrawItem
@@ -87,12 +87,12 @@ Public Class ParameterControl
             'フォーカスのある項目の場合
             'e.Stateで調べなければならない
             'e.FocusRectangleを通すとフォーカスがない
-            Dim selectQuery As Rectangle
+            Dim selRect As Rectangle
             If CBool(e.State And DrawItemState.Selected) Then
                'The Bounds property doesn't give correct height on first item
-               selectQuery = New Rectangle(e.Bounds.X, e.Bounds.Y, cmb.Width, cmb.GetItemHeight(e.Index))
+               selRect = New Rectangle(e.Bounds.X, e.Bounds.Y, cmb.Width, cmb.GetItemHeight(e.Index))
                '選択している項目を塗りつぶし
-               e.Graphics.FillRectangle(selBrush, selectQuery)
+               e.Graphics.FillRectangle(selBrush, selRect)
                'focusの描画
                e.DrawFocusRectangle()
             End If
@@ -102,8 +102,6 @@ Public Class ParameterControl
 
             'テキストの描画
             'テキストカラー
-
-            Dim itemSizeText As SizeF = e.Graphics.MeasureString(cmb.Items(e.Index).ToString(), e.Font)
 
             If CBool(e.State And DrawItemState.Selected) Then
                foreBrush = New SolidBrush(SystemColors.HighlightText)

@@ -33,7 +33,7 @@ Public Class HotKey
             Return True
         End If
 
-        Dim b As Boolean = (NativeMethod.RegisterHotKey(Me.Handle, Me.ID, Me.Modifiers, Me.Key))
+        Dim b As Boolean = NativeMethod.RegisterHotKey(Me.Handle, Me.ID, Me.Modifiers, Me.Key)
 
         Me._IsRegist = b
 
@@ -160,9 +160,9 @@ Public Class HotkeyManager
     ''' Finds the hotkey whose lParam matches a WM_HOTKEY message's lParam. Returns Nothing when
     ''' none matches.
     ''' </summary>
-    Public Function GetHotkey(ByVal lPamam As IntPtr) As HotKey
+    Public Function GetHotkey(ByVal lParam As IntPtr) As HotKey
 
-        Return registHotkeys.Values.FirstOrDefault(Function(p) p.lParam = lPamam)
+        Return registHotkeys.Values.FirstOrDefault(Function(p) p.lParam = lParam)
 
     End Function
 

@@ -83,7 +83,7 @@ Public NotInheritable Class VersionChecker
     ''' バージョン情報のパース
     ''' </summary>
     ''' <param name="document">ドキュメント</param>
-    Private Shared Function SetVersionInfo(document As Xml.XmlDocument) As Boolean
+    Private Shared Sub SetVersionInfo(document As Xml.XmlDocument)
         openVersion = New OpenVersionInfo
 
         'バージョン情報
@@ -96,9 +96,7 @@ Public NotInheritable Class VersionChecker
         For Each node As Xml.XmlNode In document.SelectNodes("/version/modifies/modify")
             openVersion.Modifies.Add(node.InnerText)
         Next
-
-        Return Nothing
-    End Function
+    End Sub
 
 #Region "Client"
 
