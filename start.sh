@@ -4,9 +4,9 @@
 set -eu
 cd "$(dirname "$0")"
 bash stubs/build.sh
-dotnet build 005_RalletorMailRemocon/src/RalletorMailRemocon.vbproj -nologo -v q
+dotnet build RalletorMailRemocon/src/RalletorMailRemocon.vbproj -nologo -v q
 export LD_LIBRARY_PATH=$PWD/build/stubs${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}
 /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:8025 &
 trap 'kill $!' EXIT
-cd 005_RalletorMailRemocon/src/bin/Debug/net48
+cd RalletorMailRemocon/src/bin/Debug/net48
 if [ -n "${DISPLAY:-}" ]; then mono RalletorMailRemocon.exe; else xvfb-run -a mono RalletorMailRemocon.exe; fi
